@@ -48,7 +48,7 @@ Friend Class EnumerateNetwork
     '  WNetEnumResource function
     Private Declare Function WNetEnumResource Lib "mpr.dll" Alias _
     "WNetEnumResourceA" (ByVal hEnum As Integer, ByRef lpcCount As _
-    Integer, ByVal lpBuffer As Integer, ByRef lpBufferSize As _
+    Integer, ByVal lpBuffer As IntPtr, ByRef lpBufferSize As _
     Integer) As Integer
 
     '  WNetCloseEnum function
@@ -131,7 +131,7 @@ Friend Class EnumerateNetwork
                 ' 2 and 2 are RESOURCE_GLOBALNET and RESOURCEUSAGE_CONTAINER, passed with a zeroed
                 ' structure to open the top of the network.
                 result = WNetOpenEnum(2, 0, 2, _
-                     DirectCast(Nothing, NETRESOURCE), enumHandle)
+                     New NETRESOURCE, enumHandle)
             End If
         Else
             ' Nested calls open the enumeration beneath the resource the caller just read.
@@ -178,7 +178,7 @@ Friend Class EnumerateNetwork
 
                 '  Call the MPR to get results
                 result = _
-                    WNetEnumResource(enumHandle, numEntries, enumBuffer.ToInt32, _
+                    WNetEnumResource(enumHandle, numEntries, enumBuffer, _
                     bufferSize)
                 ' On any error other than no-more-items, the buffer and handle are released before
                 ' leaving, and the function returns Nothing.
@@ -191,7 +191,7 @@ Friend Class EnumerateNetwork
                 '  Process the entries returned
                 For i = 1 To numEntries
                     '  Copy each NETRESOURCE into managed memory
-                    structptr = New IntPtr(ptr.ToInt32)
+                    structptr = New IntPtr(ptr.ToInt64)
                     ' Entries sit back to back at the start of the buffer. Their strings point
                     ' elsewhere in the same buffer, so they are copied out before the buffer is
                     ' freed.
@@ -199,7 +199,7 @@ Friend Class EnumerateNetwork
                       DirectCast(Marshal.PtrToStructure(structptr, _
                       GetType(NETRESOURCE)), NETRESOURCE)
                     ' Steps past one entry to the next.
-                    ptr = New IntPtr(ptr.ToInt32 + Len(networkResource))
+                    ptr = New IntPtr(ptr.ToInt64 + Marshal.SizeOf(networkResource))
 
                     '  Find out what is to be sent depending on the level of recursion
                     '
