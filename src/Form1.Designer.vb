@@ -33,6 +33,16 @@ Partial Public Class Form1
         Me.MenuItemView = New System.Windows.Forms.MenuItem
         Me.MenuItemShowPasswords = New System.Windows.Forms.MenuItem
         Me.MenuItemShowCurrentPassword = New System.Windows.Forms.MenuItem
+        Me.MenuItemComputers = New System.Windows.Forms.MenuItem
+        Me.MenuItemImport = New System.Windows.Forms.MenuItem
+        Me.MenuItemComputersSeparator1 = New System.Windows.Forms.MenuItem
+        Me.MenuItemGenerate = New System.Windows.Forms.MenuItem
+        Me.MenuItemAssign = New System.Windows.Forms.MenuItem
+        Me.MenuItemAssignRandom = New System.Windows.Forms.MenuItem
+        Me.MenuItemComputersSeparator2 = New System.Windows.Forms.MenuItem
+        Me.MenuItemUpdate = New System.Windows.Forms.MenuItem
+        Me.MenuItemVerify = New System.Windows.Forms.MenuItem
+        Me.MenuItemUnlock = New System.Windows.Forms.MenuItem
         Me.DataGridPasswords = New System.Windows.Forms.DataGrid
         Me.DataGridTableStylePasswords = New System.Windows.Forms.DataGridTableStyle
         Me.ColumnComputer = New System.Windows.Forms.DataGridTextBoxColumn
@@ -47,7 +57,7 @@ Partial Public Class Form1
         '
         'MainMenu1
         '
-        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItemFile, Me.MenuItemView})
+        Me.MainMenu1.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItemFile, Me.MenuItemView, Me.MenuItemComputers})
         '
         'MenuItemFile
         '
@@ -103,6 +113,57 @@ Partial Public Class Form1
         '
         Me.MenuItemShowCurrentPassword.Index = 1
         Me.MenuItemShowCurrentPassword.Text = "Show &current row's password"
+        '
+        'MenuItemComputers
+        '
+        Me.MenuItemComputers.Index = 2
+        Me.MenuItemComputers.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MenuItemImport, Me.MenuItemComputersSeparator1, Me.MenuItemGenerate, Me.MenuItemAssign, Me.MenuItemAssignRandom, Me.MenuItemComputersSeparator2, Me.MenuItemUpdate, Me.MenuItemVerify, Me.MenuItemUnlock})
+        Me.MenuItemComputers.Text = "&Computers"
+        '
+        'MenuItemImport
+        '
+        Me.MenuItemImport.Index = 0
+        Me.MenuItemImport.Text = "&Import computers..."
+        '
+        'MenuItemComputersSeparator1
+        '
+        Me.MenuItemComputersSeparator1.Index = 1
+        Me.MenuItemComputersSeparator1.Text = "-"
+        '
+        'MenuItemGenerate
+        '
+        Me.MenuItemGenerate.Index = 2
+        Me.MenuItemGenerate.Text = "&Generate password..."
+        '
+        'MenuItemAssign
+        '
+        Me.MenuItemAssign.Index = 3
+        Me.MenuItemAssign.Text = "&Assign password..."
+        '
+        'MenuItemAssignRandom
+        '
+        Me.MenuItemAssignRandom.Index = 4
+        Me.MenuItemAssignRandom.Text = "Assign &random passwords"
+        '
+        'MenuItemComputersSeparator2
+        '
+        Me.MenuItemComputersSeparator2.Index = 5
+        Me.MenuItemComputersSeparator2.Text = "-"
+        '
+        'MenuItemUpdate
+        '
+        Me.MenuItemUpdate.Index = 6
+        Me.MenuItemUpdate.Text = "&Update passwords on computers"
+        '
+        'MenuItemVerify
+        '
+        Me.MenuItemVerify.Index = 7
+        Me.MenuItemVerify.Text = "&Verify passwords"
+        '
+        'MenuItemUnlock
+        '
+        Me.MenuItemUnlock.Index = 8
+        Me.MenuItemUnlock.Text = "Un&lock admin accounts"
         '
         'DataGridPasswords
         '
@@ -192,6 +253,16 @@ Partial Public Class Form1
     Friend WithEvents MenuItemView As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItemShowPasswords As System.Windows.Forms.MenuItem
     Friend WithEvents MenuItemShowCurrentPassword As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItemComputers As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItemImport As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItemComputersSeparator1 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItemGenerate As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItemAssign As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItemAssignRandom As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItemComputersSeparator2 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItemUpdate As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItemVerify As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItemUnlock As System.Windows.Forms.MenuItem
     Friend WithEvents DataGridPasswords As System.Windows.Forms.DataGrid
     Friend WithEvents DataGridTableStylePasswords As System.Windows.Forms.DataGridTableStyle
     Friend WithEvents ColumnComputer As System.Windows.Forms.DataGridTextBoxColumn

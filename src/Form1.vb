@@ -99,6 +99,102 @@ Public Class Form1
 
 #End Region
 
+#Region "Computers"
+
+    Private Sub MenuItemImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemImport.Click
+        Dim import As New ImportComputers
+        import.ShowDialog(Me)
+        ' Cancel leaves the list of computers empty.
+        For Each computer As String In import.computers
+            If import.isPasswordRandom Then
+                TablePasswords.Rows.Add(computer, import.adminUsername, randomPW(8, 12))
+            Else
+                TablePasswords.Rows.Add(computer, import.adminUsername, import.password)
+            End If
+        Next
+    End Sub
+
+    Private Sub MenuItemGenerate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemGenerate.Click
+        Dim generator As New FrmGenPasswds
+        Dim computers As ArrayList = selectedComputers()
+        If generator.ShowDialog(Me) = DialogResult.OK AndAlso computers.Count > 0 Then
+            showProgress(New ChPassThermo(computers, generator.txtPassword.Text))
+        End If
+    End Sub
+
+    Private Sub MenuItemAssign_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemAssign.Click
+        Dim computers As ArrayList = selectedComputers()
+        If computers.Count = 0 Then
+            Return
+        End If
+        Dim dialog As New dialogGet2Strings("New password for the selected computers:", "Assign password", "Password:", "Confirm:", True)
+        dialog.ShowDialog(Me)
+        If dialog.isCancelled Then
+            Return
+        End If
+        If dialog.TextBoxInput1.Text <> dialog.TextBoxInput2.Text Then
+            MsgBox(New NTPassword().TranslateResultCode(NTPassword.NTPasswordERR_PasswordsDoNotMatch), MsgBoxStyle.Exclamation, "Assign password")
+            Return
+        End If
+        showProgress(New ChPassThermo(computers, dialog.TextBoxInput1.Text))
+    End Sub
+
+    Private Sub MenuItemAssignRandom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemAssignRandom.Click
+        Dim computers As ArrayList = selectedComputers()
+        If computers.Count > 0 Then
+            showProgress(New ChPassThermo(computers))
+        End If
+    End Sub
+
+    Private Sub MenuItemUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemUpdate.Click
+        Dim computers As ArrayList = selectedComputers()
+        If computers.Count > 0 Then
+            showProgress(New UpdateThermo(computers))
+        End If
+    End Sub
+
+    Private Sub MenuItemVerify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemVerify.Click
+        Dim computers As ArrayList = selectedComputers()
+        If computers.Count > 0 Then
+            showProgress(New VerifyThermo(computers))
+        End If
+    End Sub
+
+    Private Sub MenuItemUnlock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemUnlock.Click
+        Dim computers As ArrayList = selectedComputers()
+        If computers.Count > 0 Then
+            showProgress(New UnlockThermo(computers))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The Computer names of the grid's selected rows, else of the current row, as the progress
+    ''' windows take them. Empty when the table has no row.
+    ''' </summary>
+    Private Function selectedComputers() As ArrayList
+        Dim computers As New ArrayList
+        Dim manager As CurrencyManager = CType(BindingContext(DataGridPasswords.DataSource, DataGridPasswords.DataMember), CurrencyManager)
+        For row As Integer = 0 To manager.Count - 1
+            If DataGridPasswords.IsSelected(row) Then
+                computers.Add(stripNothings(CType(manager.List(row), DataRowView)("Computer")))
+            End If
+        Next
+        If computers.Count = 0 AndAlso manager.Position >= 0 AndAlso manager.Position < manager.Count Then
+            computers.Add(stripNothings(CType(manager.Current, DataRowView)("Computer")))
+        End If
+        Return computers
+    End Function
+
+    ''' <summary>
+    ''' A progress window has started its work when it is made; it closes itself when done.
+    ''' </summary>
+    Private Sub showProgress(ByVal progress As Form)
+        progress.ShowDialog(Me)
+        DataGridPasswords.Refresh()
+    End Sub
+
+#End Region
+
 #Region "Files"
 
     ''' <summary>

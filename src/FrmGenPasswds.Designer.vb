@@ -77,7 +77,6 @@ Partial Class FrmGenPasswds
         '
         Me.txtPassword.Location = New System.Drawing.Point(16, 16)
         Me.txtPassword.Name = "txtPassword"
-        Me.txtPassword.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
         Me.txtPassword.ReadOnly = True
         Me.txtPassword.Size = New System.Drawing.Size(224, 20)
         Me.txtPassword.TabIndex = 22

@@ -9,7 +9,7 @@ Partial Public Class FrmGenPasswds
         Me.txtPassword.UseSystemPasswordChar = Not globals.revealPW
         Me.btnGen_Click(sender, e)
     End Sub 'frmGenPasswd_Load
-    Private Sub revealPicBox_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub revealPicBox_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles picReveal.Click
         globals.revealPW = Not globals.revealPW
         Me.txtPassword.UseSystemPasswordChar = Not globals.revealPW
     End Sub 'revealPicBox_Click

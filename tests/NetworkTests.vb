@@ -7,23 +7,15 @@ Imports System.IO
 Public Class NetworkTests
     Implements IDisposable
 
-    Private ReadOnly network As String = Path.GetTempFileName()
+    Private ReadOnly network As String = NetworkFile("CORP|PC1|Administrator|Old1!pw|0", "CORP|PC2|Administrator|Old2!pw|18", "LAB|LAB1|Admin||16")
     Private ReadOnly accounts As New NTPassword
-
-    Public Sub New()
-        File.WriteAllLines(network, {
-            "CORP" & vbTab & "PC1" & vbTab & "Administrator" & vbTab & "Old1!pw" & vbTab & "0",
-            "CORP" & vbTab & "PC2" & vbTab & "Administrator" & vbTab & "Old2!pw" & vbTab & "18",
-            "LAB" & vbTab & "LAB1" & vbTab & "Admin" & vbTab & "" & vbTab & "16"})
-        Environment.SetEnvironmentVariable("XSBAP_NETWORK", network)
-    End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         File.Delete(network)
     End Sub
 
     Private Function Account(ByVal computer As String) As String()
-        Return File.ReadAllLines(network).Select(Function(line) line.Split(ControlChars.Tab)).First(Function(fields) fields(1) = computer)
+        Return AccountIn(network, computer)
     End Function
 
     <Fact>

@@ -36,6 +36,24 @@ Friend Module Windows
         Return main
     End Function
 
+    ''' <summary>
+    ''' Points the stand-in of stubs/ at a new network file of accounts written "domain|computer|
+    ''' user|password|flags", and returns the file's path.
+    ''' </summary>
+    Friend Function NetworkFile(ParamArray accounts() As String) As String
+        Dim path As String = IO.Path.GetTempFileName()
+        IO.File.WriteAllLines(path, accounts.Select(Function(line) line.Replace("|", ControlChars.Tab)))
+        Environment.SetEnvironmentVariable("XSBAP_NETWORK", path)
+        Return path
+    End Function
+
+    ''' <summary>
+    ''' The fields of a computer's account in the network file.
+    ''' </summary>
+    Friend Function AccountIn(ByVal network As String, ByVal computer As String) As String()
+        Return IO.File.ReadAllLines(network).Select(Function(line) line.Split(ControlChars.Tab)).First(Function(fields) fields(1) = computer)
+    End Function
+
     Friend Sub AddRow(ByVal computer As String, ByVal user As String, ByVal password As Object)
         TablePasswords.Rows.Add(computer, user, password)
     End Sub
