@@ -117,8 +117,8 @@ Public Class Form1
     Private Sub MenuItemGenerate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemGenerate.Click
         Dim generator As New FrmGenPasswds
         Dim computers As ArrayList = selectedComputers()
-        If generator.ShowDialog(Me) = DialogResult.OK AndAlso computers.Count > 0 Then
-            showProgress(New ChPassThermo(computers, generator.txtPassword.Text))
+        If generator.ShowDialog(Me) = DialogResult.OK Then
+            showProgress(computers, Function(list) New ChPassThermo(list, generator.txtPassword.Text))
         End If
     End Sub
 
@@ -136,35 +136,23 @@ Public Class Form1
             MsgBox(New NTPassword().TranslateResultCode(NTPassword.NTPasswordERR_PasswordsDoNotMatch), MsgBoxStyle.Exclamation, "Assign password")
             Return
         End If
-        showProgress(New ChPassThermo(computers, dialog.TextBoxInput1.Text))
+        showProgress(computers, Function(list) New ChPassThermo(list, dialog.TextBoxInput1.Text))
     End Sub
 
     Private Sub MenuItemAssignRandom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemAssignRandom.Click
-        Dim computers As ArrayList = selectedComputers()
-        If computers.Count > 0 Then
-            showProgress(New ChPassThermo(computers))
-        End If
+        showProgress(selectedComputers(), Function(list) New ChPassThermo(list))
     End Sub
 
     Private Sub MenuItemUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemUpdate.Click
-        Dim computers As ArrayList = selectedComputers()
-        If computers.Count > 0 Then
-            showProgress(New UpdateThermo(computers))
-        End If
+        showProgress(selectedComputers(), Function(list) New UpdateThermo(list))
     End Sub
 
     Private Sub MenuItemVerify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemVerify.Click
-        Dim computers As ArrayList = selectedComputers()
-        If computers.Count > 0 Then
-            showProgress(New VerifyThermo(computers))
-        End If
+        showProgress(selectedComputers(), Function(list) New VerifyThermo(list))
     End Sub
 
     Private Sub MenuItemUnlock_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemUnlock.Click
-        Dim computers As ArrayList = selectedComputers()
-        If computers.Count > 0 Then
-            showProgress(New UnlockThermo(computers))
-        End If
+        showProgress(selectedComputers(), Function(list) New UnlockThermo(list))
     End Sub
 
     ''' <summary>
@@ -186,11 +174,14 @@ Public Class Form1
     End Function
 
     ''' <summary>
-    ''' A progress window has started its work when it is made; it closes itself when done.
+    ''' Makes a progress window on the computers, unless there are none, and shows it. The window
+    ''' starts its work when it is made and closes itself when done.
     ''' </summary>
-    Private Sub showProgress(ByVal progress As Form)
-        progress.ShowDialog(Me)
-        DataGridPasswords.Refresh()
+    Private Sub showProgress(ByVal computers As ArrayList, ByVal makeProgress As Func(Of ArrayList, Form))
+        If computers.Count > 0 Then
+            makeProgress(computers).ShowDialog(Me)
+            DataGridPasswords.Refresh()
+        End If
     End Sub
 
 #End Region

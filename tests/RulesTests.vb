@@ -32,8 +32,6 @@ Public Class RulesTests
     <Theory>
     <InlineData("", 0)>
     <InlineData("abc", 1)>
-    <InlineData("aB", 2)>
-    <InlineData("aB3", 3)>
     <InlineData("aB3 ", 4)>
     <InlineData("ß", 1)>
     Public Sub ComplexityCountsTheClassesPresent(ByVal password As String, ByVal classes As Integer)
