@@ -24,6 +24,8 @@ Public Class ChPassThermo
         isRandom = False
         assignedPW = newPassword
 
+        ' The handle lets the thread Invoke on this form before it is shown.
+        CreateHandle()
         workThread = New System.Threading.Thread(AddressOf Me.pwThread)
         workThread.Start()
     End Sub
@@ -34,6 +36,8 @@ Public Class ChPassThermo
         isRandom = True
         assignedPW = ""
 
+        ' The handle lets the thread Invoke on this form before it is shown.
+        CreateHandle()
         workThread = New System.Threading.Thread(AddressOf Me.pwThread)
         workThread.Start()
     End Sub
@@ -64,14 +68,18 @@ Public Class ChPassThermo
         Dim pwIndex As Integer = 0
         Dim progCount As Integer = 0
 
+        ' The controls, and the table that the grid shows, are touched on the form's own thread.
+        Me.Invoke(Sub()
         ProgressBarVerify.Minimum = 0
         ProgressBarVerify.Maximum = computers.Count
+        End Sub)
 
         For cmpIndex = 0 To computers.Count - 1
+            Me.Invoke(Sub()
             Label1.Text = "[" + (cmpIndex + 1).ToString + "/" & computers.Count & "] Assigning password to " & computers(cmpIndex) & "..."
             ProgressBarVerify.Value = cmpIndex
             For pwIndex = 0 To TablePasswords.Rows.Count - 1
-                If TablePasswords.Rows(pwIndex)("Computer") = computers(cmpIndex) Then
+                If stripNothings(TablePasswords.Rows(pwIndex)("Computer")) = computers(cmpIndex) Then
                     If isRandom Then
                         TablePasswords.Rows(pwIndex)("Password") = randomPW(8, 12)
                     Else
@@ -80,11 +88,12 @@ Public Class ChPassThermo
                     Exit For
                 End If
             Next
+            End Sub)
         Next
 
-        ProgressBarVerify.Value = ProgressBarVerify.Maximum
+        Me.Invoke(Sub() ProgressBarVerify.Value = ProgressBarVerify.Maximum)
         System.Threading.Thread.Sleep(100)
-        Me.Close()
+        Me.Invoke(Sub() Me.Close())
     End Sub
 
 #End Region

@@ -24,6 +24,8 @@ Partial Public Class UpdateThermo
         computers = computerList
         wasRevealed = revealPW
 
+        ' The handle lets the thread Invoke on this form before it is shown.
+        CreateHandle()
         workThread = New System.Threading.Thread(AddressOf updatePWThread)
         workThread.Start()
     End Sub
@@ -54,10 +56,14 @@ Partial Public Class UpdateThermo
         Dim result As Integer = 0   'From ResetPassword
         ' One NTPassword instance serves every computer in the list.
         Dim thisPW As New NTPassword
+        ' The controls, and the table that the grid shows, are touched on the form's own thread.
+        Me.Invoke(Sub()
         ProgressBarVerify.Minimum = 0
         ProgressBarVerify.Maximum = computers.Count
+        End Sub)
 
         For i = 0 To computers.Count - 1
+            Me.Invoke(Sub()
             Label1.Text = "[" & _
                 (i + 1).ToString & "/" & CStr(computers.Count) & _
                 "] Updating password on " & computers(i) & _
@@ -65,33 +71,36 @@ Partial Public Class UpdateThermo
             ' Value i shows how many computers are finished, and an empty list skips straight to
             ' closing.
             ProgressBarVerify.Value = i
+            End Sub)
             For r = 0 To TablePasswords.Rows.Count - 1
                 ' Only the first matching row is reset. Duplicate rows and computers with no row
                 ' are left alone.
-                If TablePasswords.Rows(r)("Computer") = computers(i) Then
+                If stripNothings(TablePasswords.Rows(r)("Computer")) = computers(i) Then
                     If Not wasRevealed Then
                         revealPW = True
                     End If
-                    password = TablePasswords.Rows(r)("Password")
+                    password = stripNothings(TablePasswords.Rows(r)("Password"))
                     If Not wasRevealed Then
                         revealPW = False
                     End If
                     result = thisPW.ResetPassword(stripNothings(TablePasswords.Rows(r)("Computer")), stripNothings(TablePasswords.Rows(r)("Admin Username")), stripNothings(password))
                     ' Only a result of 0 counts as updated; any other code marks the row as
                     ' failed.
+                    Me.Invoke(Sub()
                     If result = 0 Then
                         TablePasswords.Rows(r)("Updated") = "--------"
                     Else
                         TablePasswords.Rows(r)("Updated") = "-------"
                     End If
+                    End Sub)
                     Exit For
                 End If
             Next
         Next
-        ProgressBarVerify.Value = ProgressBarVerify.Maximum
+        Me.Invoke(Sub() ProgressBarVerify.Value = ProgressBarVerify.Maximum)
         ' Short pause so the full bar is visible before the window closes.
         System.Threading.Thread.Sleep(100)
-        Me.Close()
+        Me.Invoke(Sub() Me.Close())
     End Sub
 
 

@@ -26,7 +26,9 @@ Partial Public Class VerifyThermo
         ' The starting revealPW value is kept so the loop and Cancel can put it back as it was.
         wasRevealed = revealPW
 
-        ' The work starts in the constructor, before the form is shown.
+        ' The work starts in the constructor, before the form is shown; the handle lets the thread
+        ' Invoke on the form meanwhile.
+        CreateHandle()
         workThread = New System.Threading.Thread(AddressOf verifyPWThread)
         workThread.Start()
     End Sub
@@ -53,43 +55,48 @@ Partial Public Class VerifyThermo
         Dim i As Integer = 0
         Dim r As Integer = 0
         Dim password As String = Nothing
+        ' The controls, and the table that the grid shows, are touched on the form's own thread.
+        Me.Invoke(Sub()
         ProgressBarVerify.Minimum = 0
         ' With Maximum set to the count and Value set to i, the bar shows how many computers are
         ' finished. An empty list skips the loop and closes at once.
         ProgressBarVerify.Maximum = computers.Count
+        End Sub)
 
         For i = 0 To computers.Count - 1
+            Me.Invoke(Sub()
             Label1.Text = "[" & _
                 (i + 1).ToString & "/" & CStr(computers.Count) & _
                 "] Verifying password on " & computers(i) & _
                 "..."
             ProgressBarVerify.Value = i
+            End Sub)
             For r = 0 To TablePasswords.Rows.Count - 1
                 ' Only the first row matching the computer is checked. Later duplicate rows stay
                 ' unchanged, and a computer with no row is skipped.
-                If TablePasswords.Rows(r)("Computer") = computers(i) Then
+                If stripNothings(TablePasswords.Rows(r)("Computer")) = computers(i) Then
                     If Not wasRevealed Then
                         ' revealPW is raised only around reading the password, so after the loop
                         ' it matches wasRevealed.
                         revealPW = True
                     End If
-                    password = TablePasswords.Rows(r)("Password")
+                    password = stripNothings(TablePasswords.Rows(r)("Password"))
                     If Not wasRevealed Then
                         revealPW = False
                     End If
                     If (validatePW(stripNothings(TablePasswords.Rows(r)("Computer")), stripNothings(TablePasswords.Rows(r)("Admin Username")), stripNothings(password))) Then
-                        TablePasswords.Rows(r)("Verified") = "--------"
+                        Me.Invoke(Sub() TablePasswords.Rows(r)("Verified") = "--------")
                     Else
-                        TablePasswords.Rows(r)("Verified") = "-------"
+                        Me.Invoke(Sub() TablePasswords.Rows(r)("Verified") = "-------")
                     End If
                     Exit For
                 End If
             Next
         Next
-        ProgressBarVerify.Value = ProgressBarVerify.Maximum
+        Me.Invoke(Sub() ProgressBarVerify.Value = ProgressBarVerify.Maximum)
         ' Short pause so the full bar is visible before the window closes.
         System.Threading.Thread.Sleep(100)
-        Me.Close()
+        Me.Invoke(Sub() Me.Close())
     End Sub
 
     Function validatePW(ByVal server As String, ByVal username As String, ByVal password As String) As Boolean

@@ -109,20 +109,21 @@ Public Class ComputerCommandsTests
     <Fact>
     Public Sub UpdateThenVerifyMarkTheRowsAndAWrongPasswordIsNotVerified()
         AddRow("PC1", "Administrator", "New1!pw")
-        AddRow("PC3", "Administrator", "New3!pw")
+        AddRow(Nothing, "Administrator", "x")
+        AddRow("PC3", "Administrator", DBNull.Value)
         main.DataGridPasswords.Select(0)
-        main.DataGridPasswords.Select(1)
+        main.DataGridPasswords.Select(2)
 
         main.MenuItemUpdate.PerformClick()
         Assert.Equal("New1!pw", AccountIn(network, "PC1")(3))
-        Assert.Equal("New3!pw", AccountIn(network, "PC3")(3))
-        Assert.Equal({"--------", "--------"}, Column("Updated"))
+        Assert.Equal("", AccountIn(network, "PC3")(3))
+        Assert.Equal({"--------", "", "--------"}, Column("Updated"))
 
-        TablePasswords.Rows(1)("Password") = "wrong"
+        TablePasswords.Rows(0)("Password") = "wrong"
         main.DataGridPasswords.Select(0)
-        main.DataGridPasswords.Select(1)
+        main.DataGridPasswords.Select(2)
         main.MenuItemVerify.PerformClick()
-        Assert.Equal({"--------", "-------"}, Column("Verified"))
+        Assert.Equal({"-------", "", "--------"}, Column("Verified"))
     End Sub
 
     <Fact>

@@ -28,6 +28,8 @@ Friend Module Windows
     ''' A main window, shown so that Load has made the table's columns, with the table emptied.
     ''' </summary>
     Friend Function ShownForm1() As Form1
+        ' As under a debugger: a control touched off its own thread throws.
+        Control.CheckForIllegalCrossThreadCalls = True
         Dim main As New Form1
         main.Show()
         TablePasswords.Clear()
