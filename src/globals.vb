@@ -85,9 +85,10 @@ Module globals
         If minValue > maxValue Then
             Throw New ArgumentOutOfRangeException("minValue")
         End If
-        Dim range As Long = CLng(maxValue) - CLng(minValue)
+        ' Both bounds can be returned, so a caller's Length - 1 reaches the last character.
+        Dim range As Long = CLng(maxValue) - CLng(minValue) + 1
         ' Equal bounds return minValue without drawing, so randomPW(8, 8) always gives length 8.
-        If range = 0 Then
+        If range = 1 Then
             Return minValue
         End If
         Dim bytes(3) As Byte

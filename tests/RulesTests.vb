@@ -40,11 +40,14 @@ Public Class RulesTests
 
     <Fact>
     Public Sub RandomPasswordsStayWithinTheBoundsAndHaveThreeClasses()
+        Dim lengths As New HashSet(Of Integer)
         For i As Integer = 1 To 500
             Dim password As String = randomPW(4, 7)
             Assert.InRange(password.Length, 4, 7)
             Assert.True(checkComplexity(password) >= 3, password)
+            lengths.Add(password.Length)
         Next
+        Assert.Contains(7, lengths)
         Assert.Equal(8, randomPW(8, 8).Length)
     End Sub
 End Class
