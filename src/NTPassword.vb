@@ -50,6 +50,8 @@ Public Class NTPassword
    ByVal oldpassword As String, ByVal newpassword As String) As Integer
 
     Private Declare Unicode Function NetUserGetInfo Lib "netapi32.dll" (ByVal servername As String, ByVal username As String, ByVal level As Integer, ByRef buf As IntPtr) As Integer
+    ' Releases the buffer that NetUserGetInfo allocates.
+    Private Declare Function NetApiBufferFree Lib "netapi32.dll" (ByVal buf As IntPtr) As Integer
     ''' <summary>
     ''' This overload is used for level 1008, whose structure is a single flags DWORD. Passing the
     ''' Integer ByRef supplies its address.
@@ -127,6 +129,7 @@ Public Class NTPassword
             Throw New NTPasswordException("Error retrieving account lockout information needed for unlocking account. No Windows Error Code provided. Details: " & e.Message)
         Finally
             userInfo20 = Nothing
+            If infoPointer <> IntPtr.Zero Then NetApiBufferFree(infoPointer)
             infoPointer = Nothing
         End Try
 
@@ -165,6 +168,7 @@ Public Class NTPassword
             Return NTPasswordERR_UndefinedError
         Finally
             userInfo20 = Nothing
+            If infoPointer <> IntPtr.Zero Then NetApiBufferFree(infoPointer)
             infoPointer = Nothing
         End Try
 
@@ -198,6 +202,7 @@ Public Class NTPassword
             Throw New NTPasswordException("Error retrieving account lockout information. No Windows Error Code provided. Details: " & e.Message)
         Finally
             userInfo20 = Nothing
+            If infoPointer <> IntPtr.Zero Then NetApiBufferFree(infoPointer)
             infoPointer = Nothing
         End Try
 
@@ -226,6 +231,7 @@ Public Class NTPassword
             Throw New NTPasswordException("Error retrieving disabled account information. No Windows Error Code provided. Details: " & e.Message)
         Finally
             userInfo20 = Nothing
+            If infoPointer <> IntPtr.Zero Then NetApiBufferFree(infoPointer)
             infoPointer = Nothing
         End Try
 

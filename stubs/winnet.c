@@ -95,11 +95,11 @@ static void utf16_to_utf8(const wchar16 *s, char *out, size_t size)
     out[n] = 0;
 }
 
-/* A new UTF-16 copy of a UTF-8 string, for a buffer handed to the caller. */
-static wchar16 *utf8_to_utf16(const char *s)
+/* Writes a UTF-8 string as UTF-16 to out, which holds strlen(s) + 1 units; returns out. */
+static wchar16 *utf8_to_utf16(const char *s, wchar16 *out)
 {
     const unsigned char *p = (const unsigned char *)s;
-    wchar16 *out = calloc(2 * strlen(s) + 1, sizeof *out), *o = out;
+    wchar16 *o = out;
     while (*p) {
         uint32_t c = *p++;
         int more = c >= 0xF0 ? 3 : c >= 0xE0 ? 2 : c >= 0xC0 ? 1 : 0;
@@ -112,6 +112,7 @@ static wchar16 *utf8_to_utf16(const char *s)
         }
         *o++ = c;
     }
+    *o = 0;
     return out;
 }
 
@@ -156,17 +157,26 @@ int NetUserGetInfo(const char *server, const char *user, uint32_t level, void **
     struct account *a;
     int rc = find_account(server, user, &a);
     USER_INFO_20 *info;
+    size_t units;
     if (rc)
         return rc;
     if (level != 20)
         return 124; /* ERROR_INVALID_LEVEL */
-    info = calloc(1, sizeof *info);
-    info->name = utf8_to_utf16(a->user);
-    info->full_name = utf8_to_utf16(a->user);
-    info->comment = utf8_to_utf16("");
+    /* One block, the strings after the structure, so that NetApiBufferFree releases it all. */
+    units = strlen(a->user) + 1;
+    info = calloc(1, sizeof *info + (2 * units + 1) * sizeof(wchar16));
+    info->name = utf8_to_utf16(a->user, (wchar16 *)(info + 1));
+    info->full_name = utf8_to_utf16(a->user, info->name + units);
+    info->comment = info->full_name + units;
     info->flags = a->flags;
     info->user_id = 1000 + (uint32_t)(a - accounts);
     *buffer = info;
+    return 0;
+}
+
+int NetApiBufferFree(void *buffer)
+{
+    free(buffer);
     return 0;
 }
 
