@@ -33,7 +33,7 @@ Friend Module DataSetCrypt
         Dim cryptStream As CryptoStream
 
         Try
-            fStream = New FileStream(filePath, FileMode.Open)
+            fStream = New FileStream(filePath, FileMode.Open, FileAccess.Read)
             readr = New StreamReader(fStream)
 
             rijnd = New RijndaelManaged

@@ -63,10 +63,7 @@ Partial Public Class FrmGenPasswds
 #Region "Form_TextChanged"
 #End Region 'Form_TextChanged
     Private Sub btnCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCopy.Click
-        ' Copies only while the text is masked; when it is revealed, Copy does nothing.
-        If Me.txtPassword.UseSystemPasswordChar = True Then
-            Clipboard.SetText(Me.txtPassword.Text)
-        End If
+        Clipboard.SetText(Me.txtPassword.Text)
     End Sub 'btnCopy_Click
 
 End Class
