@@ -164,10 +164,9 @@ int NetUserGetInfo(const char *server, const char *user, uint32_t level, void **
         return 124; /* ERROR_INVALID_LEVEL */
     /* One block, the strings after the structure, so that NetApiBufferFree releases it all. */
     units = strlen(a->user) + 1;
-    info = calloc(1, sizeof *info + (2 * units + 1) * sizeof(wchar16));
-    info->name = utf8_to_utf16(a->user, (wchar16 *)(info + 1));
-    info->full_name = utf8_to_utf16(a->user, info->name + units);
-    info->comment = info->full_name + units;
+    info = calloc(1, sizeof *info + (units + 1) * sizeof(wchar16));
+    info->name = info->full_name = utf8_to_utf16(a->user, (wchar16 *)(info + 1));
+    info->comment = info->name + units;
     info->flags = a->flags;
     info->user_id = 1000 + (uint32_t)(a - accounts);
     *buffer = info;
