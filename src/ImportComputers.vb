@@ -145,7 +145,7 @@ Public Class ImportComputers
     '
     'Prepare the form for data.
     '
-    Private Sub AddManagedServer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ImportComputers_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         refreshDomainList()
     End Sub
 

@@ -98,7 +98,7 @@ Public Class NTPassword
         ' This stays -1 until a native call returns. A non-negative value in the Catch means a
         ' call completed, and its code is returned instead of throwing.
         Dim rc As Integer = -1
-        Dim rc2 As Integer
+        Dim parmErr As Integer
         Dim newFlags As Integer
         Try
             rc = NetUserGetInfo(serverName, userName, 20, infoPointer)
@@ -120,7 +120,7 @@ Public Class NTPassword
             newFlags = (userInfo20.flags And Not UF_LOCKOUT)
             ' Level 1008 replaces the whole flags word, so every other bit is carried over from
             ' the value just read. Example: flags &H213 become &H203.
-            rc = NetUserSetInfo(serverName, userName, 1008, newFlags, rc2)
+            rc = NetUserSetInfo(serverName, userName, 1008, newFlags, parmErr)
 
         Catch e As Exception
             If rc >= 0 Then
@@ -139,7 +139,7 @@ Public Class NTPassword
         Dim infoPointer As IntPtr
         Dim userInfo20 As New USER_INFO_20
         Dim rc As Integer = -1
-        Dim rc2 As Integer
+        Dim parmErr As Integer
         Dim newFlags As Integer
         Try
             rc = NetUserGetInfo(serverName, userName, 20, infoPointer)
@@ -157,7 +157,7 @@ Public Class NTPassword
             newFlags = (userInfo20.flags And Not UF_ACCOUNTDISABLE)
             ' As in UnlockAccount, only the disable bit is cleared. Example: flags &H203 become
             ' &H201.
-            rc = NetUserSetInfo(serverName, userName, 1008, newFlags, rc2)
+            rc = NetUserSetInfo(serverName, userName, 1008, newFlags, parmErr)
 
         Catch e As Exception
             If rc >= 0 Then

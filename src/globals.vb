@@ -40,12 +40,12 @@ Module globals
         Dim j As Integer = 0
         Dim password As String = ""
         Dim length As Integer = 0
-        Dim r2 As Integer = 0
+        Dim characterClass As Integer = 0
         Dim n As Integer = 0
         length = nextRandom(smallest, largest)
         For j = 1 To length
-            r2 = nextRandom(0, 9)
-            Select Case r2
+            characterClass = nextRandom(0, 9)
+            Select Case characterClass
                 Case 0, 1, 2, 3 'lowercase
                     n = nextRandom(0, "abcdefghijklmnopqrstuvwxyz".Length - 1)
                     password += "abcdefghijklmnopqrstuvwxyz".Chars(n)
