@@ -122,15 +122,14 @@ Friend Class EnumerateNetwork
                 nLevel = 2
                 lpnrLocal.dwDisplayType = RESOURCEDISPLAYTYPE_DOMAIN
                 lpnrLocal.dwScope = RESOURCE_GLOBALNET
-                lpnrLocal.dwType = 0        'SHARE_TYPE_ANY
-                lpnrLocal.dwUsage = 2       'Enumerate only containers
+                lpnrLocal.dwType = RESOURCETYPE_ANY
+                lpnrLocal.dwUsage = RESOURCEUSAGE_CONTAINER       'Enumerate only containers
                 lpnrLocal.lpProvider = "Microsoft Windows Network"
                 lpnrLocal.lpRemoteName = StartDom
-                result = WNetOpenEnum(RESOURCE_GLOBALNET, 0, 0, lpnrLocal, enumHandle)
+                result = WNetOpenEnum(RESOURCE_GLOBALNET, RESOURCETYPE_ANY, 0, lpnrLocal, enumHandle)
             Else                  'Enumerate the whole network showing all network resources
-                ' 2 and 2 are RESOURCE_GLOBALNET and RESOURCEUSAGE_CONTAINER, passed with a zeroed
-                ' structure to open the top of the network.
-                result = WNetOpenEnum(2, 0, 2, _
+                ' A zeroed structure opens the top of the network.
+                result = WNetOpenEnum(RESOURCE_GLOBALNET, RESOURCETYPE_ANY, RESOURCEUSAGE_CONTAINER, _
                      New NETRESOURCE, enumHandle)
             End If
         Else

@@ -84,10 +84,9 @@ Partial Public Class UpdateThermo
                         revealPW = False
                     End If
                     result = thisPW.ResetPassword(stripNothings(TablePasswords.Rows(r)("Computer")), stripNothings(TablePasswords.Rows(r)("Admin Username")), stripNothings(password))
-                    ' Only a result of 0 counts as updated; any other code marks the row as
-                    ' failed.
+                    ' Only NERR_SUCCESS counts as updated; any other code marks the row as failed.
                     Me.Invoke(Sub()
-                    If result = 0 Then
+                    If result = NTPassword.NERR_SUCCESS Then
                         TablePasswords.Rows(r)("Updated") = "--------"
                     Else
                         TablePasswords.Rows(r)("Updated") = "-------"

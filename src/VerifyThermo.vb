@@ -105,8 +105,8 @@ Partial Public Class VerifyThermo
         ' it was and the result code alone gives the answer.
         Dim result As Integer = thisPW.ChangePassword(stripNothings(server), stripNothings(username), stripNothings(password), stripNothings(password), stripNothings(password))
 
-        'If this function returns 0, 1325, 2245, 1327 or 1328 then our verification is successful
-        If (result = 0 Or result = 2245 Or result = 1325 Or result = 1327 Or result = 1328) Then
+        'If this function returns one of these codes then our verification is successful
+        If (result = NTPassword.NERR_SUCCESS Or result = NTPassword.NERR_PasswordTooShort Or result = NTPassword.ERROR_PASSWORD_RESTRICTION Or result = NTPassword.ERROR_ACCOUNT_RESTRICTION Or result = NTPassword.ERROR_TIME_RESTRICTION) Then
             Return True
         Else
             Return False
