@@ -66,7 +66,6 @@ Public Class ChPassThermo
     Private Sub pwThread()
         Dim cmpIndex As Integer = 0
         Dim pwIndex As Integer = 0
-        Dim progCount As Integer = 0
 
         ' The controls, and the table that the grid shows, are touched on the form's own thread.
         Me.Invoke(Sub()

@@ -167,7 +167,6 @@ Friend Class EnumerateNetwork
                 Marshal.AllocHGlobal(bufferSize)      'Allocated retrieval buffer
             Do
                 Dim ptr As IntPtr = enumBuffer        'Pointer to incremented retrieval buffer
-                Dim structptr As IntPtr
                 Dim i As Integer                      'Iterates through returned resources
                 Dim networkResource As NETRESOURCE    'Instantiated NETRESOURCE used to parse traverse enumerated resources
 
@@ -190,12 +189,11 @@ Friend Class EnumerateNetwork
                 '  Process the entries returned
                 For i = 1 To numEntries
                     '  Copy each NETRESOURCE into managed memory
-                    structptr = New IntPtr(ptr.ToInt64)
                     ' Entries sit back to back at the start of the buffer. Their strings point
                     ' elsewhere in the same buffer, so they are copied out before the buffer is
                     ' freed.
                     networkResource = _
-                      DirectCast(Marshal.PtrToStructure(structptr, _
+                      DirectCast(Marshal.PtrToStructure(ptr, _
                       GetType(NETRESOURCE)), NETRESOURCE)
                     ' Steps past one entry to the next.
                     ptr = New IntPtr(ptr.ToInt64 + Marshal.SizeOf(networkResource))

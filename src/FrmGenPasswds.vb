@@ -15,16 +15,14 @@ Partial Public Class FrmGenPasswds
     End Sub 'revealPicBox_Click
 
     Private Sub btnGen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGen.Click
-        Dim password As String
         Dim pwToAdd As String
         Dim complexity As Integer
         Me.listBox1.Items.Clear()
         For j As Integer = 1 To 10
             ' Both bounds come from the same control, so every password has exactly the chosen
             ' length, 8 to 20.
-            password = globals.randomPW(CInt(numCharactersToPick.Value), CInt(Me.numCharactersToPick.Value))
+            pwToAdd = globals.randomPW(CInt(numCharactersToPick.Value), CInt(Me.numCharactersToPick.Value))
             'Check the password to see if it is already in the list - if so, create a new password
-            pwToAdd = password
 
             'Check for the pwToAdd being in the listBox1 already
             If Me.listBox1.FindString(pwToAdd) = -1 Then

@@ -25,7 +25,6 @@ Public Class ImportComputers
         Dim list As TreeView
         Dim tn As TreeNode = Nothing
         Dim wo As Object = Nothing
-        Dim i As Integer
         Dim first As Boolean = True
 
         'Disable this form's controls
@@ -42,8 +41,7 @@ Public Class ImportComputers
         ' thread.
         Refresh()
 
-        i = 1
-        list = EnumerateNetwork.GetEnumNet(i, tn, Nothing, wo)
+        list = EnumerateNetwork.GetEnumNet(1, tn, Nothing, wo)
 
         If Not IsNothing(list) Then
             Dim nodesEnum As System.Collections.IEnumerator = list.Nodes.GetEnumerator
@@ -105,7 +103,6 @@ Public Class ImportComputers
         Dim list As TreeView
         Dim tn As TreeNode = Nothing
         Dim wo As Object = Nothing
-        Dim i As Integer
         Dim nodeEnum As System.Collections.IEnumerator
 
         'Disable this form's controls
@@ -118,9 +115,8 @@ Public Class ImportComputers
 
         Refresh()
 
-        i = 1
         ' The selected item's text is passed as the domain whose computers are listed.
-        list = EnumerateNetwork.GetEnumNet(i, tn, CStr(ComboBoxDomains.SelectedItem), wo)
+        list = EnumerateNetwork.GetEnumNet(1, tn, CStr(ComboBoxDomains.SelectedItem), wo)
 
         'Clear the list of computers:
         ListBoxComputers.Items.Clear()

@@ -298,6 +298,6 @@ Public Class NTPassword
         End Select
         ' Codes not listed above fall back to the system message text. Example: 2 gives "Error
         ' code 2  (Hex: 0x2): " followed by that text.
-        Return "Error code " & x.ToString & "  (Hex: 0x" & Hex(x).ToString & "): " & New Win32Exception(x).Message
+        Return "Error code " & x.ToString & "  (Hex: 0x" & Hex(x) & "): " & New Win32Exception(x).Message
     End Function
 End Class

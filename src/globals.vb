@@ -32,11 +32,6 @@ Module globals
     ''' the password needs at least 4 characters or Substring throws.
     ''' </summary>
     Public Function randomPW(ByVal smallest As Integer, ByVal largest As Integer) As String
-        Dim useLowercase As Boolean = False
-        Dim useUppercase As Boolean = False
-        Dim useSpecial As Boolean = False
-        Dim useNumbers As Boolean = False
-        Dim analysisPass As Integer = 0
         Dim j As Integer = 0
         Dim password As String = ""
         Dim length As Integer = 0
